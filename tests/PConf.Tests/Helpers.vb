@@ -1,5 +1,10 @@
+Imports Microsoft.Win32
+
 ''' <summary> Runs the program's forms the way the application does, with the message loop pumped. </summary>
 Module Helpers
+    Public Const Interfaces As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\services\Tcpip\Parameters\Interfaces\"
+    Public Const Printers As String = "HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Control\Print\Printers\"
+
     ''' <summary> Lets the form's events and timer run for the given time. </summary>
     Public Sub Pump(seconds As Double)
         Dim watch = Diagnostics.Stopwatch.StartNew()
@@ -7,6 +12,18 @@ Module Helpers
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         End While
+    End Sub
+
+    ''' <summary> Empties the (temporary) registry keys the program and the stand-ins use. </summary>
+    Public Sub ClearRegistry()
+        Registry.LocalMachine.DeleteSubKeyTree("SYSTEM", False)
+        Registry.CurrentUser.DeleteSubKeyTree("Software", False)
+    End Sub
+
+    ''' <summary> Records a static address for a card, as Windows keeps it. </summary>
+    Public Sub SetCard(id As String, ip As String, mask As String)
+        Registry.SetValue(Interfaces & id, "IPAddress", {ip}, RegistryValueKind.MultiString)
+        Registry.SetValue(Interfaces & id, "SubnetMask", {mask}, RegistryValueKind.MultiString)
     End Sub
 
     ''' <summary> Creates and shows the main form, which runs its Load job. </summary>
