@@ -7,5 +7,5 @@ TMP=$(mktemp -d); mkdir -p "$TMP/home"
 RUNNER=$(dotnet nuget locals global-packages -l | sed 's/^[^:]*: *//')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 cd tests/PConf.Tests/bin/Debug/net48 && HOME="$TMP/home" MONO_REGISTRY_PATH="$TMP/machine" mono "$RUNNER" PConf.Tests.dll -noshadow -parallel none
 rc=$?
-[ -n "$XVFB_PID" ] && kill $XVFB_PID
+[ -n "$XVFB_PID" ] && kill $XVFB_PID && wait $XVFB_PID 2>/dev/null
 rm -rf "$TMP"; exit $rc

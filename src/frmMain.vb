@@ -294,7 +294,7 @@ Partial Public Class frmMain
                 ' DNS back to DHCP and clears the search list.
                 If bFixedIP = True Then
                     'set a fixed ip address
-                    sNetSystemLine = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\netsh.exe interface " & sNetworkType & " set address name=""" & lblSetName.Text & """ "
+                    sNetSystemLine = IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.System), "netsh.exe") & " interface " & sNetworkType & " set address name=""" & lblSetName.Text & """ "
 
                     sNetSystemLine = sNetSystemLine & "" & sSource & "static "
                     sNetSystemLine = sNetSystemLine & sAddress & lblSetIP.Text & " "
@@ -307,16 +307,16 @@ Partial Public Class frmMain
                     Shell(sNetSystemLine, AppWinStyle.MinimizedNoFocus, True, 20000)
 
                     If iWinVersion < 6 Then
-                        sNetSystemLine = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\netsh.exe interface " & sNetworkType & " set dns """ & lblSetName.Text & """ static " & lblSetDNS1.Text & " Primary"
+                        sNetSystemLine = IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.System), "netsh.exe") & " interface " & sNetworkType & " set dns """ & lblSetName.Text & """ static " & lblSetDNS1.Text & " Primary"
                     Else
-                        sNetSystemLine = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\netsh.exe interface " & sNetworkType & " add dnsserver name=""" & lblSetName.Text & """ address=" & lblSetDNS2.Text & " index=1"
+                        sNetSystemLine = IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.System), "netsh.exe") & " interface " & sNetworkType & " add dnsserver name=""" & lblSetName.Text & """ address=" & lblSetDNS2.Text & " index=1"
                     End If
                     Shell(sNetSystemLine, AppWinStyle.MinimizedNoFocus, True, 20000)
 
                     If iWinVersion < 6 Then
-                        sNetSystemLine = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\netsh.exe interface " & sNetworkType & " add dns """ & lblSetName.Text & """ " & lblSetDNS2.Text & ""
+                        sNetSystemLine = IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.System), "netsh.exe") & " interface " & sNetworkType & " add dns """ & lblSetName.Text & """ " & lblSetDNS2.Text & ""
                     Else
-                        sNetSystemLine = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\netsh.exe interface " & sNetworkType & " add dnsserver name=""" & lblSetName.Text & """ address=" & lblSetDNS1.Text & " index=1"
+                        sNetSystemLine = IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.System), "netsh.exe") & " interface " & sNetworkType & " add dnsserver name=""" & lblSetName.Text & """ address=" & lblSetDNS1.Text & " index=1"
                     End If
                     Shell(sNetSystemLine, AppWinStyle.MinimizedNoFocus, True, 20000)
                     ' Writing under HKEY_LOCAL_MACHINE, like the netsh changes, needs
@@ -324,9 +324,9 @@ Partial Public Class frmMain
                     ' value is the DNS suffix search list.
                     My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\Tcpip\Parameters", "SearchList", "branch.example")
                 Else
-                    sNetSystemLine = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\netsh.exe interface " & sNetworkType & " set address name=""" & lblSetName.Text & """ " & sSource & "dhcp "
+                    sNetSystemLine = IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.System), "netsh.exe") & " interface " & sNetworkType & " set address name=""" & lblSetName.Text & """ " & sSource & "dhcp "
                     Shell(sNetSystemLine, AppWinStyle.MinimizedNoFocus, True, 20000)
-                    sNetSystemLine = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\netsh.exe interface " & sNetworkType & " set dns name=""" & lblSetName.Text & """ " & sSource & "dhcp "
+                    sNetSystemLine = IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.System), "netsh.exe") & " interface " & sNetworkType & " set dns name=""" & lblSetName.Text & """ " & sSource & "dhcp "
                     Shell(sNetSystemLine, AppWinStyle.MinimizedNoFocus, True, 20000)
                     My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\Tcpip\Parameters", "SearchList", "")
                 End If

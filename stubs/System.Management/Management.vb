@@ -4,6 +4,7 @@
 Imports System.Collections
 Imports System.Collections.Generic
 Imports System.Net.NetworkInformation
+Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports Microsoft.Win32
 
@@ -133,11 +134,29 @@ Namespace System.Management
                     Dim item As New ManagementObject
                     item.Properties("Description") = card.Description
                     item.Properties("SettingID") = card.Id
+                    ReloadKey("SYSTEM\CurrentControlSet\Services\Tcpip\Parameters\Interfaces\" & card.Id)
                     result.Add(item)
                 End If
             Next
             Return result
         End Function
+
+        ''' <summary>
+        ''' WMI reports a card's live configuration. Mono's registry keeps a copy of each key per
+        ''' process, so the card's copy is saved and dropped: the program's next reads then see what another
+        ''' process (the netsh stand-in) recorded, as on Windows.
+        ''' </summary>
+        Private Shared Sub ReloadKey(path As String)
+            Using key = Registry.LocalMachine.OpenSubKey(path)
+                If key Is Nothing Then Return
+                Dim handlerType = GetType(Registry).Assembly.GetType("Microsoft.Win32.KeyHandler")
+                Dim flags = BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+                Dim handler = handlerType.GetMethod("Lookup", flags).Invoke(Nothing, {key, False})
+                handlerType.GetMethod("Flush", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(handler, Nothing)
+                Dim dir = handlerType.GetField("Dir", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(handler)
+                handlerType.GetMethod("Drop", flags, Nothing, {GetType(String)}, Nothing).Invoke(Nothing, {dir})
+            End Using
+        End Sub
     End Class
 
 End Namespace

@@ -20,10 +20,14 @@ Module Helpers
         Registry.CurrentUser.DeleteSubKeyTree("Software", False)
     End Sub
 
-    ''' <summary> Records a static address for a card, as Windows keeps it. </summary>
-    Public Sub SetCard(id As String, ip As String, mask As String)
-        Registry.SetValue(Interfaces & id, "IPAddress", {ip}, RegistryValueKind.MultiString)
-        Registry.SetValue(Interfaces & id, "SubnetMask", {mask}, RegistryValueKind.MultiString)
+    ''' <summary> Records a card's static address and DNS servers, as Windows keeps them, for other processes too. </summary>
+    Public Sub SetCard(id As String, ip As String, mask As String, Optional dns As String = "")
+        Using key = Registry.LocalMachine.CreateSubKey("SYSTEM\CurrentControlSet\services\Tcpip\Parameters\Interfaces\" & id)
+            key.SetValue("IPAddress", {ip}, RegistryValueKind.MultiString)
+            key.SetValue("SubnetMask", {mask}, RegistryValueKind.MultiString)
+            key.SetValue("NameServer", dns)
+            key.Flush()
+        End Using
     End Sub
 
     ''' <summary> Creates and shows the main form, which runs its Load job. </summary>
