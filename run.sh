@@ -9,5 +9,8 @@ if ! grep -qs IPAddress "$REG"; then
   m=""; p=$2; for i in 1 2 3 4; do m="$m${m:+.}$(( p >= 8 ? 255 : p > 0 ? 256 - (1 << (8 - p)) : 0 ))"; p=$((p - 8)); done
   netsh.exe interface ipv4 set address name="lo" source=static address="$1" mask="$m"
 fi
-cd src/bin/Debug/net48 && mono PConf.exe
+mono stubs/out/Printer.exe --address 127.0.0.142 --model "Branch Laser" & PRINTER_PID=$!
+sleep 1
+(cd src/bin/Debug/net48 && mono PConf.exe)
+kill $PRINTER_PID
 [ -n "$XVFB_PID" ] && kill $XVFB_PID

@@ -38,3 +38,28 @@ Module Helpers
         Return form
     End Function
 End Module
+
+''' <summary> The printer stand-in of stubs/, running on an address of this machine. </summary>
+Public Class PrinterDevice
+    Implements IDisposable
+    Public Const Model As String = "Branch Laser"
+    Private ReadOnly Process As Process
+
+    Public Sub New(address As String)
+        Dim exe = IO.Path.Combine(Environment.GetEnvironmentVariable("MONO_PATH"), "Printer.exe")
+        Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ --address " & address & " --model """ & Model & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Process.StandardOutput.ReadLine()
+    End Sub
+
+    ''' <summary> The device's page at the given address, as the device answers it now. </summary>
+    Public Shared Function Page(url As String) As String
+        Using client As New Net.WebClient
+            Return client.DownloadString(url)
+        End Using
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Process.Kill()
+        Process.WaitForExit()
+    End Sub
+End Class
