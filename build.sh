@@ -8,7 +8,7 @@ fi
 for p in stubs/*/*.vbproj src/PConf.vbproj; do
   out=$(dotnet build -nologo -v q "$p" 2>&1) || { echo "$out"; exit 1; }
 done
-export MONO_IOMAP=all MONO_PATH="$ROOT/stubs/out" PATH="$ROOT/stubs/bin:$PATH"
+export MONO_IOMAP=all MONO_PATH="$ROOT/stubs/out" PATH="$ROOT/stubs/bin:$PATH" MONO_BROWSER_ENGINE=webkit
 # start_display: uses $DISPLAY, or starts Xvfb on a free display and says which.
 start_display() {
   [ -n "$DISPLAY" ] && return

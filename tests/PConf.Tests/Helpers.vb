@@ -30,6 +30,18 @@ Module Helpers
         End Using
     End Sub
 
+    ''' <summary> Raises a control's event as a user's action does, through its On... method. </summary>
+    Public Sub Raise(control As Control, method As String, args As EventArgs)
+        GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {args})
+    End Sub
+
+    ''' <summary> A clean registry with card lo at 127.0.0.1, and a printer stand-in running at the address. </summary>
+    Public Function StartPrinter(address As String) As PrinterDevice
+        ClearRegistry()
+        SetCard("lo", "127.0.0.1", "255.0.0.0")
+        Return New PrinterDevice(address)
+    End Function
+
     ''' <summary> Creates and shows the main form, which runs its Load job. </summary>
     Public Function ShowMain() As frmMain
         Dim form As New frmMain()

@@ -43,7 +43,7 @@ Public Class NetworkCardTests
         Using form = ShowMain()
             form.ListView1.Visible = False
             form.cmdFindPrinters.PerformClick()
-            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.cmdFindPrinters, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Raise(form.cmdFindPrinters, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
             Assert.True(form.ListView1.Visible)
             Dim rows = form.ListView1.Items.Cast(Of ListViewItem)().OrderBy(Function(i) i.Text).ToList()
             Assert.Equal({"copier", "USB001", "Online"}, rows(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(c) c.Text))

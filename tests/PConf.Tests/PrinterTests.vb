@@ -1,12 +1,51 @@
+Imports Microsoft.Win32
+
 Public Class PrinterTests
+    Private Const Ip As String = "http://127.0.0.142/cgi-bin/dynamic/config/net/"
+
+    ''' <summary> Double-clicks the printer's row in the list, as the user does. </summary>
+    Private Sub OpenPrinter(form As frmMain)
+        form.ListView1.Visible = True
+        form.ListView1.Items(0).Selected = True
+        Raise(form.ListView1, "OnDoubleClick", EventArgs.Empty)
+    End Sub
+
     <Fact>
-    Public Sub LookOn142FindsThePrinter()
-        ClearRegistry()
-        SetCard("lo", "127.0.0.1", "255.0.0.0")
-        Using device As New PrinterDevice("127.0.0.142"), form = ShowMain()
+    Public Sub DoubleClickReadsPrinterSettings()
+        Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
+            OpenPrinter(form)
+            Assert.Equal(PrinterDevice.Model, form.lblSelectedPrinter.Text)
+            Assert.Equal("127.0.0.142", form.lblSelectedPrinterPort.Text)
+            Assert.Equal({"False", "127.0.0.142", "255.255.255.0", "127.0.0.1", "0.0.0.0"}, {form.lblSelectedPrinterDHCP.Text, form.lblSelectedPrinterIP.Text, form.lblSelectedPrinterSM.Text, form.lblSelectedPrinterGW.Text, form.lblSelectedPrinterDNS1.Text})
+            Assert.Equal({"127.0.0.182", "255.255.255.240", "127.0.0.190", "172.30.64.210", "172.30.64.220"}, {form.lblRequiredPrinterIP.Text, form.lblRequiredPrinterSM.Text, form.lblRequiredPrinterGW.Text, form.lblRequiredPrinterDNS1.Text, form.lblRequiredPrinterDNS2.Text})
+            Assert.True(form.cmdSetPrinterDriverPort.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WsdPortIsResolvedThroughTheRegistry()
+        Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
+            Const Enumerated As String = "HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Enum\SWD\"
+            Registry.SetValue(Printers & PrinterDevice.Model, "Port", "WSD-1")
+            Registry.SetValue(Enumerated & "PRINTENUM\WSD-1", "ContainerID", "{5f0c}")
+            Registry.SetValue(Enumerated & "DAFWSDProvider\urn:uuid:5f0c", "LocationInformation", "http://127.0.0.142:80/WebService")
+            form.cmdFindPrinters.PerformClick()
+            OpenPrinter(form)
+            Assert.Equal("127.0.0.142", form.lblSelectedPrinterIP.Text)
+            Registry.SetValue(Printers & PrinterDevice.Model, "Port", "WSD-2")
+            form.cmdFindPrinters.PerformClick()
+            OpenPrinter(form)
+            Assert.Equal("Unable to get IP from WSD Port", form.lblStatus.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LookOn142FindsAndReadsThePrinter()
+        Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
             form.cmdSelectPrinterAt142.PerformClick()
             Assert.Equal("Found " & PrinterDevice.Model & " at 127.0.0.142", form.lblFoundPrinter.Text)
             Assert.Equal(PrinterDevice.Model, form.cmdSelectPrinterAt142.Tag)
+            Assert.Equal("127.0.0.142", form.lblSelectedPrinterIP.Text)
         End Using
     End Sub
 
@@ -15,5 +54,46 @@ Public Class PrinterTests
         IO.File.Delete(gsErrorLogFile)
         Assert.Equal("N/A", GetPrinterFromIP("127.0.0.150"))
         Assert.Contains("Module Name: modWebStuff", IO.File.ReadAllText(gsErrorLogFile))
+    End Sub
+
+    <Fact>
+    Public Sub SetSelectedPrinterSetsDnsThenAddress()
+        Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
+            OpenPrinter(form)
+            form.cmdSetSelectedPrinter.PerformClick()
+            Assert.Equal("Printer has bee set to 127.0.0.182.", form.lblStatus.Text)
+            Dim page = PrinterDevice.Page("http://127.0.0.182/cgi-bin/dynamic/config/net/network.html")
+            Assert.Contains("DNS: 172.30.64.210, 172.30.64.220, 8.8.8.8", page)
+            Assert.Contains("<TD>255.255.255.240</TD>", PrinterDevice.Page("http://127.0.0.182/cgi-bin/dynamic/config/net/ip.html"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SetSelectedToDhcpChecksDhcp()
+        Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
+            OpenPrinter(form)
+            form.cmdSetSelectedPrinterToDHCP.PerformClick()
+            Pump(0.5)
+            Assert.Contains("DHCP: True", PrinterDevice.Page(Ip & "network.html"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WebViewsShowThePrinterPages()
+        Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
+            form.ListView1.Items(0).Selected = True
+            form.ViewConfigurationOnWebInterfaceToolStripMenuItem.PerformClick()
+            Pump(1)
+            Dim view = Application.OpenForms.OfType(Of frmWebBrowser)().Single()
+            Assert.Equal(Ip & "ip.html", view.WebBrowser1.Url.ToString())
+            Assert.Equal("TCP/IP", view.WebBrowser1.Document.Title)
+            view.Close()
+            form.cmdWeb.PerformClick()
+            Pump(1)
+            view = Application.OpenForms.OfType(Of frmWebBrowser)().Single()
+            Assert.Equal("http://127.0.0.142/", view.WebBrowser1.Url.ToString())
+            Assert.Equal(PrinterDevice.Model, view.WebBrowser1.Document.Title)
+            view.Close()
+        End Using
     End Sub
 End Class
