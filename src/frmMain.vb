@@ -997,7 +997,7 @@ Partial Public Class frmMain
             Refresh()
             ' Deleted only between stop and start, while the service is down. This discards every
             ' queued job on the PC, not only the selected printer's.
-            sPrintSpooler = Environment.GetFolderPath(Environment.SpecialFolder.System) & "\spool\PRINTERS"   '-   "C:\windows\system32\spool\PRINTERS" 
+            sPrintSpooler = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.System), "spool", "PRINTERS")   '-   "C:\windows\system32\spool\PRINTERS" 
             If DeleteAllFilesInFolderAndSubFolders(sPrintSpooler) = True Then
             End If
 

@@ -96,4 +96,60 @@ Public Class PrinterTests
             view.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SetPrinterDriverPortCreatesPortAndResetsSpooler()
+        IO.Directory.CreateDirectory("spool/PRINTERS/sub")
+        IO.File.WriteAllText("spool/PRINTERS/sub/job.spl", "job")
+        Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
+            OpenPrinter(form)
+            form.cmdSetPrinterDriverPort.PerformClick()
+            Const Port As String = "HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Control\Print\Monitors\Standard TCP/IP Port\Ports\127.0.0.182"
+            Assert.Equal({"127.0.0.182", "127.0.0.182", 9100}, {Registry.GetValue(Port, "HostName", ""), Registry.GetValue(Port, "IPAddress", ""), Registry.GetValue(Port, "PortNumber", 0)})
+            Assert.Equal("127.0.0.182", Registry.GetValue(Printers & PrinterDevice.Model, "Port", ""))
+            Assert.True(form.lblNewPort.Visible)
+            Assert.Equal("127.0.0.182", form.lblNewPort.Text)
+            Assert.Equal("All Done", form.lblStatus.Text)
+            Assert.Equal(ServiceProcess.ServiceControllerStatus.Running, form.ServiceController1.Status)
+            Assert.Empty(IO.Directory.GetFileSystemEntries("spool/PRINTERS"))
+            form.cmdFindPrinters.PerformClick()
+            Assert.Equal("127.0.0.182", form.ListView1.Items(0).SubItems(1).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExistingPortWithTheAddressIsReused()
+        Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
+            Const Ports As String = "SYSTEM\ControlSet001\Control\Print\Monitors\Standard TCP/IP Port\Ports"
+            Registry.SetValue("HKEY_LOCAL_MACHINE\" & Ports & "\office", "HostName", "127.0.0.182")
+            OpenPrinter(form)
+            form.cmdSetPrinterDriverPort.PerformClick()
+            Assert.Equal("office", Registry.GetValue(Printers & PrinterDevice.Model, "Port", ""))
+            Assert.Equal({"127.0.0.142", "office"}, Registry.LocalMachine.OpenSubKey(Ports).GetSubKeyNames().OrderBy(Function(n) n))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SpoolFolderIsEmptiedButKept()
+        IO.Directory.CreateDirectory("spooltest/a/b")
+        IO.File.WriteAllText("spooltest/a/b/job.spl", "job")
+        IO.File.WriteAllText("spooltest/job.shd", "job")
+        Using form As New frmMain()
+            Assert.True(form.DeleteAllFilesInFolderAndSubFolders("spooltest"))
+            Assert.Empty(IO.Directory.GetFileSystemEntries("spooltest"))
+            Assert.False(form.DeleteAllFilesInFolderAndSubFolders("spooltest/missing"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SpoolerLabelFollowsTheService()
+        Using form = ShowMain()
+            form.ServiceController1.Stop()
+            Pump(1.5)
+            Assert.Equal("Stopped", form.lblServiceStatus.Text)
+            form.ServiceController1.Start()
+            Pump(1.5)
+            Assert.Equal("Running", form.lblServiceStatus.Text)
+        End Using
+    End Sub
 End Class
