@@ -55,7 +55,6 @@ Namespace Mono.WebKit
                         If form IsNot Nothing AndAlso form.Count > 0 Then address = url.Split("?"c)(0) & "?" & String.Join("&", form.AllKeys.Select(Function(k) Uri.EscapeDataString(k) & "=" & Uri.EscapeDataString(form(k))))
                         html = client.DownloadString(address)
                     End If
-                    If client.ResponseHeaders IsNot Nothing AndAlso client.ResponseHeaders("Location") IsNot Nothing Then address = New Uri(New Uri(address), client.ResponseHeaders("Location")).ToString()
                 End Using
             Catch ex As Exception
                 html = "<html><head><title>Cannot display the page</title></head><body>" & Web.HttpUtility.HtmlEncode(ex.Message) & "</body></html>"
