@@ -56,7 +56,7 @@ Namespace Mono.WebKit
                         html = client.DownloadString(address)
                     End If
                 End Using
-            Catch ex As Exception
+            Catch ex As System.Exception
                 html = "<html><head><title>Cannot display the page</title></head><body>" & Web.HttpUtility.HtmlEncode(ex.Message) & "</body></html>"
             End Try
             Context.Post(Sub(state) Finish(address, html), Nothing)

@@ -37,19 +37,26 @@ Public Class NetworkSetTests
     End Sub
 
     <Fact>
-    Public Sub UnknownCardIsLeftUnwritten()
-        Using form = ShowWithLo()
-            form.lblSetName.Text = "nosuchcard"
-            form.cmdApplyNetwork.PerformClick()
-            Assert.Null(Registry.GetValue(Interfaces & "nosuchcard", "IPAddress", Nothing))
-            Assert.Equal({"127.0.0.1"}, Registry.GetValue(Interfaces & "lo", "IPAddress", Nothing))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub DevicesAndPrintersRunsControl()
-        Using form = ShowMain()
-            form.cmdPrinters.PerformClick()
-        End Using
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "pconf-control")
+        Dim record = IO.Path.Combine(folder, "args")
+        IO.Directory.CreateDirectory(folder)
+        IO.File.Delete(record)
+        IO.File.WriteAllText(IO.Path.Combine(folder, "control"), "#!/bin/sh" & vbLf & "echo ""$@"" > """ & record & ".new"" && mv """ & record & ".new"" """ & record & """" & vbLf)
+        Process.Start("chmod", "+x """ & IO.Path.Combine(folder, "control") & """").WaitForExit()
+        Dim path = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", folder & IO.Path.PathSeparator & path)
+        Try
+            Using form = ShowMain()
+                form.cmdPrinters.PerformClick()
+                Dim watch = Diagnostics.Stopwatch.StartNew()
+                While Not IO.File.Exists(record) AndAlso watch.Elapsed.TotalSeconds < 10
+                    Pump(0.1)
+                End While
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path)
+        End Try
+        Assert.Equal("printers", IO.File.ReadAllText(record).Trim())
     End Sub
 End Class

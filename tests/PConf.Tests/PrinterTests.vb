@@ -40,6 +40,20 @@ Public Class PrinterTests
     End Sub
 
     <Fact>
+    Public Sub PrinterNotAnsweringIsLoggedAndLeftAtZeros()
+        ClearRegistry()
+        SetCard("lo", "127.0.0.1", "255.0.0.0")
+        Registry.SetValue(Printers & "office", "Port", "127.0.0.150")
+        IO.File.Delete(gsErrorLogFile)
+        Using form = ShowMain()
+            OpenPrinter(form)
+            Assert.False(form.IsDisposed)
+            Assert.Equal("0.0.0.0", form.lblSelectedPrinterIP.Text)
+            Assert.Contains("Routine: ReadMyPrinter", IO.File.ReadAllText(gsErrorLogFile))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LookOn142FindsAndReadsThePrinter()
         Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
             form.cmdSelectPrinterAt142.PerformClick()
