@@ -40,10 +40,11 @@ Public Class NetworkSetTests
     Public Sub DevicesAndPrintersRunsControl()
         Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "pconf-control")
         Dim record = IO.Path.Combine(folder, "args")
+        Dim script = IO.Path.Combine(folder, "control")
         IO.Directory.CreateDirectory(folder)
         IO.File.Delete(record)
-        IO.File.WriteAllText(IO.Path.Combine(folder, "control"), "#!/bin/sh" & vbLf & "echo ""$@"" > """ & record & ".new"" && mv """ & record & ".new"" """ & record & """" & vbLf)
-        Process.Start("chmod", "+x """ & IO.Path.Combine(folder, "control") & """").WaitForExit()
+        IO.File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$@"" > """ & record & ".new"" && mv """ & record & ".new"" """ & record & """" & vbLf)
+        Process.Start("chmod", "+x """ & script & """").WaitForExit()
         Dim path = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", folder & IO.Path.PathSeparator & path)
         Try
