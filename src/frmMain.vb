@@ -892,10 +892,11 @@ Partial Public Class frmMain
                 My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Control\Print\Monitors\Standard TCP/IP Port\Ports\" & PortNameThatHasIP, "Version", 2, Microsoft.Win32.RegistryValueKind.DWord)
             End If
 
-            ' check once more, for port name as port value
+            ' check once more, for port name as port value; the names are read again, so that a
+            ' port created above is among them
 
             If bIPFound = False Then
-                For Each sPortName In ArrKeyTCPIPPports
+                For Each sPortName In oKeyTCPIPPports.GetSubKeyNames()
                     sIPFromPort = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Control\Print\Monitors\Standard TCP/IP Port\Ports\" & sPort, "IPAddress", "N/A").ToString
                     If sIPFromPort = sPort Then
                         PortNameThatHasIP = sPort
@@ -907,6 +908,8 @@ Partial Public Class frmMain
             bRet = bIPFound
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "CreatePortInRegistry", ex.Message, Erl)
+        Finally
+            If oKeyTCPIPPports IsNot Nothing Then oKeyTCPIPPports.Close()
         End Try
         Return bRet
     End Function

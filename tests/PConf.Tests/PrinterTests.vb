@@ -116,6 +116,8 @@ Public Class PrinterTests
         IO.Directory.CreateDirectory("spool/PRINTERS/sub")
         IO.File.WriteAllText("spool/PRINTERS/sub/job.spl", "job")
         Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
+            ' No Standard TCP/IP port exists yet.
+            Registry.LocalMachine.DeleteSubKeyTree("SYSTEM\ControlSet001\Control\Print\Monitors\Standard TCP/IP Port\Ports\127.0.0.142")
             OpenPrinter(form)
             form.cmdSetPrinterDriverPort.PerformClick()
             Const Port As String = "HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Control\Print\Monitors\Standard TCP/IP Port\Ports\127.0.0.182"
