@@ -151,9 +151,8 @@ Module modWeb
 
     ''' <summary>
     ''' Clicks every element whose InnerText or Name exactly equals TextOnLink, with case counted,
-    ''' not just the first one. Document.All already includes nested elements, and non-matching ones
-    ''' are searched again through their children. So one element can be visited, and clicked, more
-    ''' than once. A container whose whole text equals TextOnLink also matches.
+    ''' not just the first one. Document.All already includes nested elements, so each element is
+    ''' visited, and clicked, once. A container whose whole text equals TextOnLink also matches.
     ''' </summary>
     Public Function ClickMyLink(MyWebBrowser As System.Windows.Forms.WebBrowser, TextOnLink As String) As Boolean
         Dim bVal As Boolean = False
@@ -165,9 +164,6 @@ Module modWeb
                 If elem.InnerText = TextOnLink Or elem.Name = TextOnLink Then
                     elem.InvokeMember("click")
                     bVal = True
-                Else
-                    If FinMySubItemToClick(ElementsOnPage:=elem, TextOnLink:=TextOnLink) Then
-                    End If
                 End If
             Next
         Catch ex As Exception
@@ -237,7 +233,7 @@ Module modWeb
         Try
             Dim coll As HtmlElementCollection = MyWebBrowser.Document.All
             For Each elem As HtmlElement In coll
-                If elem.Id.ToUpper = IDOfItem.ToUpper Then
+                If UCase(elem.Id) = IDOfItem.ToUpper Then
                     elem.SetAttribute(attributeName:="Value", value:=sValueToSet)
                     bVal = True
                 Else
@@ -290,7 +286,7 @@ Module modWeb
 
             While coll.MoveNext()
                 Dim elem As HtmlElement = coll.Current
-                If elem.Id.ToUpper = IDOfItem.ToUpper Then
+                If UCase(elem.Id) = IDOfItem.ToUpper Then
                     elem.SetAttribute(attributeName:="Value", value:=sValueToSet)
                     bVal = True
                 Else

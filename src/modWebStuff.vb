@@ -27,13 +27,17 @@ Module modWebStuff
             req = Net.WebRequest.Create(u)
 21:         req.Timeout = 10000
 22:         resp = req.GetResponse
-23:         stream = resp.GetResponseStream
-24:         sr = New IO.StreamReader(stream)
-25:         sHtml = sr.ReadToEnd
+            ' Closing the response, also when the read fails, frees its connection for the next request.
+            Using resp
+23:             stream = resp.GetResponseStream
+24:             sr = New IO.StreamReader(stream)
+25:             sHtml = sr.ReadToEnd
+            End Using
 26:         sRetVal = sHtml
             ' The search counts case. For "<html><TITLE>Printer X</TITLE>", i = 14 and j = 23, so
-            ' k = 9 and the result is "Printer X".
+            ' k = 9 and the result is "Printer X". A page without "<TITLE>" keeps "N/A".
             i = InStr(sHtml, "<TITLE>") + 7
+            If i = 7 Then Exit Function
             j = InStr(i, sHtml, "<")
             k = j - i
             sName = Mid(sHtml, i, k)

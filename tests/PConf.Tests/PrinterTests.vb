@@ -56,18 +56,43 @@ Public Class PrinterTests
     <Fact>
     Public Sub LookOn142FindsAndReadsThePrinter()
         Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
-            form.cmdSelectPrinterAt142.PerformClick()
-            Assert.Equal("Found " & PrinterDevice.Model & " at 127.0.0.142", form.lblFoundPrinter.Text)
+            ' Looked up again and again, as a user may: each lookup frees its connection to the printer.
+            For n = 1 To 3
+                form.cmdSelectPrinterAt142.PerformClick()
+                Assert.Equal("Found " & PrinterDevice.Model & " at 127.0.0.142", form.lblFoundPrinter.Text)
+            Next
             Assert.Equal(PrinterDevice.Model, form.cmdSelectPrinterAt142.Tag)
             Assert.Equal("127.0.0.142", form.lblSelectedPrinterIP.Text)
         End Using
     End Sub
 
     <Fact>
-    Public Sub NothingAnsweringGivesNA()
+    Public Sub NothingAnsweringOrNoTitleGivesNA()
         IO.File.Delete(gsErrorLogFile)
         Assert.Equal("N/A", GetPrinterFromIP("127.0.0.150"))
         Assert.Contains("Module Name: modWebStuff", IO.File.ReadAllText(gsErrorLogFile))
+        Using site As New Net.HttpListener
+            site.Prefixes.Add("http://127.0.0.151:80/")
+            site.Start()
+            site.BeginGetContext(Sub(result)
+                                     Dim context = site.EndGetContext(result)
+                                     Dim page = Text.Encoding.UTF8.GetBytes("<html><title>Branch Laser</title></html>")
+                                     context.Response.OutputStream.Write(page, 0, page.Length)
+                                     context.Response.Close()
+                                 End Sub, Nothing)
+            Assert.Equal("N/A", GetPrinterFromIP("127.0.0.151"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClickMyLinkClicksANestedElementOnce()
+        Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
+            OpenPrinter(form)
+            Dim clicks = 0
+            AddHandler form.WebBrowser1.Navigating, Sub(sender, e) clicks += 1
+            Assert.True(ClickMyLink(form.WebBrowser1, "submit"))
+            Assert.Equal(1, clicks)
+        End Using
     End Sub
 
     <Fact>
