@@ -132,7 +132,7 @@ Partial Public Class frmMain
 
                     ' This must run before the registry reads below. It sets lblSettingID, the
                     ' interface GUID used in their key paths. If no WMI configuration matches,
-                    ' lblSettingID keeps its earlier value and the reads use that key.
+                    ' lblSettingID is left blank, so no other card's key is read.
                     GetLeaseInfo()
 
                     If properties.GetIPv4Properties.IsDhcpEnabled = True Then
@@ -197,7 +197,8 @@ Partial Public Class frmMain
         Try
             ' Backslashes and single quotes in the description are escaped for the WQL string
             ' literal. If several configurations match, the last one's SettingID is kept. Any
-            ' error here is ignored without logging.
+            ' error here is ignored without logging, and leaves the SettingID blank.
+            lblSettingID.Text = ""
             TCPIP = New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_NetworkAdapterConfiguration Where Description = '" & cboNetwork.Text.Replace("\", "\\").Replace("'", "\'") & "'")
             If TCPIP Is Nothing Then
             Else

@@ -41,11 +41,13 @@ Module modErrorHandling
             End If
 
             ' Each entry already ends in two newlines, and this adds a third, so entries are
-            ' separated by blank lines.
-            MyFileStreamWriter.Write(sLine & ControlChars.NewLine)
-            MyFileStreamWriter.Flush()
-            ' Closing releases the file handle so the next call can reopen the file.
-            MyFileStreamWriter.Close()
+            ' separated by blank lines. Closing releases the file handle so the next call can
+            ' reopen the file; Using closes it also when the write or flush fails.
+            Using MyFileStreamWriter
+                MyFileStreamWriter.Write(sLine & ControlChars.NewLine)
+                MyFileStreamWriter.Flush()
+                MyFileStreamWriter.Close()
+            End Using
             MyFileStreamWriter = Nothing
             c = True
 

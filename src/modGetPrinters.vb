@@ -60,6 +60,8 @@ Module modGetPrinters
                     retPrinters = retPrinters & ", "
                 End If
             Next
+            objMOC.Dispose()
+            objMOS.Dispose()
             ' The field is set only after the whole enumeration, so an exception partway through
             ' leaves the previous value in place.
             sReturnedPrinters = retPrinters

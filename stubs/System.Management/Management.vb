@@ -88,6 +88,7 @@ Namespace System.Management
     End Class
 
     Public Class ManagementObjectSearcher
+        Inherits ComponentModel.Component
         Private ReadOnly Query As String
 
         Public Sub New(queryString As String)
