@@ -2,6 +2,7 @@ Imports Microsoft.Win32
 
 Public Class PrinterTests
     Private Const Ip As String = "http://127.0.0.142/cgi-bin/dynamic/config/net/"
+    Private Const Ports As String = "SYSTEM\ControlSet001\Control\Print\Monitors\Standard TCP/IP Port\Ports"
 
     ''' <summary> Double-clicks the printer's row in the list, as the user does. </summary>
     Private Sub OpenPrinter(form As frmMain)
@@ -142,10 +143,10 @@ Public Class PrinterTests
         IO.File.WriteAllText("spool/PRINTERS/sub/job.spl", "job")
         Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
             ' No Standard TCP/IP port exists yet.
-            Registry.LocalMachine.DeleteSubKeyTree("SYSTEM\ControlSet001\Control\Print\Monitors\Standard TCP/IP Port\Ports\127.0.0.142")
+            Registry.LocalMachine.DeleteSubKeyTree(Ports & "\127.0.0.142")
             OpenPrinter(form)
             form.cmdSetPrinterDriverPort.PerformClick()
-            Const Port As String = "HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Control\Print\Monitors\Standard TCP/IP Port\Ports\127.0.0.182"
+            Const Port As String = "HKEY_LOCAL_MACHINE\" & Ports & "\127.0.0.182"
             Assert.Equal({"127.0.0.182", "127.0.0.182", 9100}, {Registry.GetValue(Port, "HostName", ""), Registry.GetValue(Port, "IPAddress", ""), Registry.GetValue(Port, "PortNumber", 0)})
             Assert.Equal("127.0.0.182", Registry.GetValue(Printers & PrinterDevice.Model, "Port", ""))
             Assert.True(form.lblNewPort.Visible)
@@ -161,7 +162,6 @@ Public Class PrinterTests
     <Fact>
     Public Sub ExistingPortWithTheAddressIsReused()
         Using printer = StartPrinter("127.0.0.142"), form = ShowMain()
-            Const Ports As String = "SYSTEM\ControlSet001\Control\Print\Monitors\Standard TCP/IP Port\Ports"
             Registry.SetValue("HKEY_LOCAL_MACHINE\" & Ports & "\office", "HostName", "127.0.0.182")
             OpenPrinter(form)
             form.cmdSetPrinterDriverPort.PerformClick()
