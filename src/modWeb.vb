@@ -179,7 +179,7 @@ Module modWeb
     Private Function FinMySubItemToClick(ByVal ElementsOnPage As HtmlElement, ByVal TextOnLink As String) As Boolean
         Dim bVal As Boolean = False
         Try
-            Dim coll As HtmlElementEnumerator = ElementsOnPage.Children.GetEnumerator()
+            Dim coll As IEnumerator = ElementsOnPage.Children.GetEnumerator()
 
             While coll.MoveNext()
                 Dim elem As HtmlElement = coll.Current
@@ -256,7 +256,7 @@ Module modWeb
         Dim bVal As Boolean = False
         Try
 
-            Dim coll As HtmlElementEnumerator = ElementsOnPage.Children.GetEnumerator()
+            Dim coll As IEnumerator = ElementsOnPage.Children.GetEnumerator()
 
             While coll.MoveNext()
                 Dim elem As HtmlElement = coll.Current
@@ -282,7 +282,7 @@ Module modWeb
         Dim bVal As Boolean = False
         Try
 
-            Dim coll As HtmlElementEnumerator = ElementsOnPage.Children.GetEnumerator()
+            Dim coll As IEnumerator = ElementsOnPage.Children.GetEnumerator()
 
             While coll.MoveNext()
                 Dim elem As HtmlElement = coll.Current
@@ -398,7 +398,7 @@ Module modWeb
         Dim bVal As Boolean = False
         Try
 
-            Dim coll As HtmlElementEnumerator = ElementsOnPage.Children.GetEnumerator()
+            Dim coll As IEnumerator = ElementsOnPage.Children.GetEnumerator()
 
             While coll.MoveNext()
                 Dim elem As HtmlElement = coll.Current
