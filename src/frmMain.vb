@@ -406,7 +406,7 @@ Partial Public Class frmMain
         Dim objSearcher As ManagementObjectSearcher
         Dim sMachineName As String
         Dim bIsDefaultPrinter As Boolean
-        Dim bIsNetworkPrinter As Boolean
+        Dim bIsOffline As Boolean
         Dim lstItem As ListViewItem
         Dim sPrinterName As String
         Dim sPrinterPort As String
@@ -425,9 +425,9 @@ Partial Public Class frmMain
                     sPrinterName = objPc("Name").ToString
                     bIsDefaultPrinter = objPc("Default")
                     sPrinterPort = objPc("PortName")
-                    ' bIsNetworkPrinter holds WorkOffline: True shows "Offline" and anything else
+                    ' bIsOffline holds WorkOffline: True shows "Offline" and anything else
                     ' shows "Online". The default printer is drawn in bold.
-                    bIsNetworkPrinter = objPc("WorkOffline").ToString.ToLower.Equals("true")
+                    bIsOffline = objPc("WorkOffline").ToString.ToLower.Equals("true")
 
                     lstItem = New ListViewItem
                     lstItem.Text = sPrinterName
@@ -442,7 +442,7 @@ Partial Public Class frmMain
                     ' menu both read the port from SubItems(1).
                     lstItem.SubItems.Add(sPrinterPort)
 
-                    If bIsNetworkPrinter = True Then
+                    If bIsOffline = True Then
                         lstItem.SubItems.Add("Offline")
                     Else
                         lstItem.SubItems.Add("Online")
@@ -563,26 +563,26 @@ Partial Public Class frmMain
     ''' <summary> WHen port is WSD this will extract the ip form the port templte. </summary>
     Private Function GetIpFromWsdPort(ByVal sPort As String) As String
         Dim sRet As String = ""
-        Dim sTemp As String
-        Dim sStart As String
+        Dim sContainerID As String
+        Dim sLocation As String
         Dim iStart As Integer
         Dim iStop As Integer
 
         Try
             ' ContainerID is read from the port's device key. Its braces are stripped to build the
             ' "urn:uuid:" key of the WSD provider, whose LocationInformation holds the device URL.
-            sTemp = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Enum\SWD\PRINTENUM\" & sPort, "ContainerID", "")
-            If sTemp <> "" Then
+            sContainerID = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Enum\SWD\PRINTENUM\" & sPort, "ContainerID", "")
+            If sContainerID <> "" Then
                 ' remove { and }
-                sTemp = sTemp.Replace("{", "").Replace("}", "")
+                sContainerID = sContainerID.Replace("{", "").Replace("}", "")
                 'get the value of LocationInformation with the address of the WSD device
-                sStart = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Enum\SWD\DAFWSDProvider\urn:uuid:" & sTemp, "LocationInformation", "")
-                If sStart <> "" Then
-                    'sStart="http://anyname.xxx.xx:xx/WebService
+                sLocation = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Enum\SWD\DAFWSDProvider\urn:uuid:" & sContainerID, "LocationInformation", "")
+                If sLocation <> "" Then
+                    'sLocation="http://anyname.xxx.xx:xx/WebService
                     'remove all up tp //
-                    iStart = InStr(sStart, "/") + 1 'start found at the top /
-                    iStop = InStrRev(sStart, ":") - 1 'stop found before the last :, the one of the port
-                    sRet = sStart.Substring(iStart, iStop - iStart)
+                    iStart = InStr(sLocation, "/") + 1 'start found at the top /
+                    iStop = InStrRev(sLocation, ":") - 1 'stop found before the last :, the one of the port
+                    sRet = sLocation.Substring(iStart, iStop - iStart)
                 End If
             End If
         Catch ex As Exception
@@ -593,10 +593,10 @@ Partial Public Class frmMain
     ''' <summary> Load data from Printer </summary>
     Private Sub ReadMyLexMarkPrinter(ByVal sIP As String)
         Dim sAddress As String
-        Dim sHalf1 As String
-        Dim sHalf2 As String
-        Dim sHalf3 As String
-        Dim sHalf4 As String
+        Dim sOctet1 As String
+        Dim sOctet2 As String
+        Dim sOctet3 As String
+        Dim sOctet4 As String
         Dim sFirstIP_3Sections As String
 
         Try
@@ -641,17 +641,17 @@ Partial Public Class frmMain
                 lblSelectedPrinterSM.Text = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(3).GetElementsByTagName("td")(1).OuterText
                 lblSelectedPrinterGW.Text = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(4).GetElementsByTagName("td")(1).OuterText
 
-                sHalf1 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(11).GetElementsByTagName("input")(2).GetAttribute("value")
-                sHalf2 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(11).GetElementsByTagName("input")(3).GetAttribute("value")
-                sHalf3 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(11).GetElementsByTagName("input")(4).GetAttribute("value")
-                sHalf4 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(11).GetElementsByTagName("input")(5).GetAttribute("value")
-                lblSelectedPrinterDNS1.Text = sHalf1 & "." & sHalf2 & "." & sHalf3 & "." & sHalf4
+                sOctet1 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(11).GetElementsByTagName("input")(2).GetAttribute("value")
+                sOctet2 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(11).GetElementsByTagName("input")(3).GetAttribute("value")
+                sOctet3 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(11).GetElementsByTagName("input")(4).GetAttribute("value")
+                sOctet4 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(11).GetElementsByTagName("input")(5).GetAttribute("value")
+                lblSelectedPrinterDNS1.Text = sOctet1 & "." & sOctet2 & "." & sOctet3 & "." & sOctet4
 
-                sHalf1 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(12).GetElementsByTagName("input")(2).GetAttribute("value")
-                sHalf2 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(12).GetElementsByTagName("input")(3).GetAttribute("value")
-                sHalf3 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(12).GetElementsByTagName("input")(4).GetAttribute("value")
-                sHalf4 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(12).GetElementsByTagName("input")(5).GetAttribute("value")
-                lblSelectedPrinterDNS2.Text = sHalf1 & "." & sHalf2 & "." & sHalf3 & "." & sHalf4
+                sOctet1 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(12).GetElementsByTagName("input")(2).GetAttribute("value")
+                sOctet2 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(12).GetElementsByTagName("input")(3).GetAttribute("value")
+                sOctet3 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(12).GetElementsByTagName("input")(4).GetAttribute("value")
+                sOctet4 = WebBrowser1.Document.GetElementsByTagName("table")(0).GetElementsByTagName("tr")(12).GetElementsByTagName("input")(5).GetAttribute("value")
+                lblSelectedPrinterDNS2.Text = sOctet1 & "." & sOctet2 & "." & sOctet3 & "." & sOctet4
 
                 lblRequiredPrinterDHCP.Text = "False"
                 sFirstIP_3Sections = lblNetIP.Text.Substring(0, InStrRev(lblNetIP.Text, "."))
