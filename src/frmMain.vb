@@ -64,12 +64,10 @@ Partial Public Class frmMain
     Private Sub GetNetworkCards()
         Dim objNetworkInterface As System.Net.NetworkInformation.NetworkInterface
         Dim allNetworkInterfaces As System.Net.NetworkInformation.NetworkInterface()
-        Dim properties As System.Net.NetworkInformation.IPInterfaceProperties
         Try
             allNetworkInterfaces = System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
 
             For Each objNetworkInterface In allNetworkInterfaces
-                properties = objNetworkInterface.GetIPProperties()
                 cboNetwork.Items.Add(objNetworkInterface.Description)
             Next
             ' Setting SelectedIndex raises cboNetwork_SelectedIndexChanged, so on load this line
@@ -125,7 +123,7 @@ Partial Public Class frmMain
                 ' Cards are matched by Description, the text shown in cboNetwork. If two cards
                 ' share a description, the later card's values overwrite the earlier one's.
                 If objNetworkInterface.Description = cboNetwork.Text Then
-                    lblSetName.Text = objNetworkInterface.Name.ToString
+                    lblSetName.Text = objNetworkInterface.Name
 
                     properties = objNetworkInterface.GetIPProperties()
                     lblNetDHCP.Text = properties.GetIPv4Properties.IsDhcpEnabled
@@ -404,7 +402,6 @@ Partial Public Class frmMain
         Dim objPc As ManagementObject
         Dim objPcs As ManagementObjectCollection
         Dim objSearcher As ManagementObjectSearcher
-        Dim sMachineName As String
         Dim bIsDefaultPrinter As Boolean
         Dim bIsOffline As Boolean
         Dim lstItem As ListViewItem
@@ -415,7 +412,6 @@ Partial Public Class frmMain
             SetStatus("Getting Printers on IP Addresses...")
             objSearcher = New ManagementObjectSearcher("Select * from Win32_Printer")
             objPcs = objSearcher.Get
-            sMachineName = ""
             ListView1.Items.Clear()
 
             For Each objPc In objPcs

@@ -10,7 +10,6 @@ Module modWebStuff
     Public Function GetPrinterFromIP(sIP) As String
         ' purpose: this will get the passed ip, surf to that IP, and find the name of the printer
         GetPrinterFromIP = "N/A"
-        Dim sRetVal As String
         Dim sHtml As String
         Dim i As Integer, j As Long, k As Long
         Dim sName As String
@@ -33,10 +32,9 @@ Module modWebStuff
 24:             sr = New IO.StreamReader(stream)
 25:             sHtml = sr.ReadToEnd
             End Using
-26:         sRetVal = sHtml
             ' The search counts case. For "<html><TITLE>Printer X</TITLE>", i = 14 and j = 23, so
             ' k = 9 and the result is "Printer X". A page without "<TITLE>" keeps "N/A".
-            i = InStr(sHtml, "<TITLE>") + 7
+26:         i = InStr(sHtml, "<TITLE>") + 7
             If i = 7 Then Exit Function
             j = InStr(i, sHtml, "<")
             k = j - i
