@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 
 Public Class PrinterTests
-    Private Const Ip As String = "http://127.0.0.142/cgi-bin/dynamic/config/net/"
+    Private Const NetConfigPages As String = "http://127.0.0.142/cgi-bin/dynamic/config/net/"
     Private Const Ports As String = "SYSTEM\ControlSet001\Control\Print\Monitors\Standard TCP/IP Port\Ports"
 
     ''' <summary> Double-clicks the printer's row in the list, as the user does. </summary>
@@ -114,7 +114,7 @@ Public Class PrinterTests
             OpenPrinter(form)
             form.cmdSetSelectedPrinterToDHCP.PerformClick()
             Pump(0.5)
-            Assert.Contains("DHCP: True", PrinterDevice.Page(Ip & "network.html"))
+            Assert.Contains("DHCP: True", PrinterDevice.Page(NetConfigPages & "network.html"))
         End Using
     End Sub
 
@@ -125,7 +125,7 @@ Public Class PrinterTests
             form.ViewConfigurationOnWebInterfaceToolStripMenuItem.PerformClick()
             Pump(1)
             Dim view = Application.OpenForms.OfType(Of frmWebBrowser)().Single()
-            Assert.Equal(Ip & "ip.html", view.WebBrowser1.Url.ToString())
+            Assert.Equal(NetConfigPages & "ip.html", view.WebBrowser1.Url.ToString())
             Assert.Equal("TCP/IP", view.WebBrowser1.Document.Title)
             view.Close()
             form.cmdWeb.PerformClick()
